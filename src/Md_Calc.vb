@@ -147,6 +147,7 @@ Module Md_Calc
                 mmRandom1 = Fc_RandomCreate(mmRndMax, mmRndMin, 0)
                 Do
                     s = " + "
+                    mmRandom1 = Math.Abs(mmRandom1)
                     ' In mode 1, a draw of 4 (about one time in six) turns the step into a
                     ' subtraction.
                     If ((mmSiki = 1) _
@@ -155,10 +156,10 @@ Module Md_Calc
                         mmRandom1 *= -1
                         s = " - "
                     End If
-                    ' mmQuest carries the running total as text and is converted back to add each
-                    ' step.
-                    mmQuest = CInt(mmQuest) + mmRandom1
-                Loop While CInt(mmQuest) < 0
+                Loop While CInt(mmQuest) + mmRandom1 < 0
+                ' mmQuest carries the running total as text and is converted back to add each
+                ' step.
+                mmQuest = CInt(mmQuest) + mmRandom1
                 .LabelNum.Text = x + 1 & "つみ目"
                 ' The label shows the size of the step; its sign is in s.
                 If (mmRandom1 < 0) Then mmRandom1 *= -1
@@ -243,8 +244,8 @@ Module Md_Calc
     Private Function Fc_DecimalCreate() As Int32
         Dim mmRandom As Int32
         Randomize()
-        ' Rounds to a value from 1 to 256; 0 is never drawn.
-        mmRandom = 255 * Rnd() + 1
+        ' Rounds to a value from 1 to 255; 0 is never drawn.
+        mmRandom = 254 * Rnd() + 1
         Return mmRandom
     End Function
 
@@ -340,7 +341,7 @@ LFC1:
                         mmQuest = mmSI1 / mmBO1 * mmSI2 / mmBO2
                         mmStr = "×"
                     Else
-                        mmQuest = mmSI1 / mmBO1 / mmSI2 / mmBO2
+                        mmQuest = mmSI1 / mmBO1 / mmSI2 * mmBO2
                         mmStr = "÷"
                     End If
             End Select
