@@ -12,7 +12,7 @@ Public Class Fm_Main
                                                       "10進数→2進数", "10進数→16進数", _
                                                       "16進数→2進数", "16進数→10進数"}, _
                                         mmShisoku}
-    Private mmEnter As Boolean
+    Private mmEnter, mmClosing As Boolean
     Private mmAsked, mmRight As Int32
     Private mmSec As Double
 
@@ -32,6 +32,11 @@ Public Class Fm_Main
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+        ' Under Mono a number typed into a NumericUpDown may not reach its Value, so the text shown
+        ' is read back into it.
+        For Each ud As NumericUpDown In {NumericUpDown1, NumericUpDown2, NumericUpDown3, NumericUpDown4}
+            ud.Value = Math.Min(ud.Maximum, Math.Max(ud.Minimum, CDec(Val(ud.Text))))
+        Next
         Dim mmMode As Int32 = ComboBox1.SelectedIndex
         Dim mmSiki As Int32 = ComboBox2.SelectedIndex
         Dim mmKeta As Int32 = NumericUpDown1.Value
@@ -61,7 +66,11 @@ Public Class Fm_Main
 
         Button1.Enabled = True
         Button3.Enabled = True
-        If (mmStoped) Then Return
+        If (mmStoped) Then
+            ' The window waited for the drill to return before closing.
+            If (mmClosing) Then Close()
+            Return
+        End If
 
         ' The flash drill asks one total: a right one scores every number flashed.
         Dim mmScore As Int32 = mmRight
@@ -87,7 +96,12 @@ Public Class Fm_Main
 
     Private Sub Fm_Main_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) _
                                                 Handles MyBase.FormClosing
-        ' A drill still waiting returns, so the program can end.
+        ' A drill still waiting returns first; the window then closes from the start button's handler,
+        ' out of the drill's DoEvents loop, so that the program ends.
+        If Not Button1.Enabled Then
+            mmClosing = True
+            e.Cancel = True
+        End If
         mmStoped = True
     End Sub
 

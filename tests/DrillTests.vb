@@ -2,7 +2,7 @@ Public Class DrillTests
     Inherits FormTest
 
     <Fact>
-    Public Sub NormalDrill_CountsRightAnswersOfEveryOperation()
+    Public Sub NormalDrill_CountsRightAnswersOfMixedOperations()
         Dim firsts As New List(Of Int32)
         Play(0, 4, 2, 8, Answering(Function(q)
                                        firsts.Add(q.Split(" "c)(0))
@@ -31,7 +31,28 @@ Public Class DrillTests
         Assert.True(f.Button1.Enabled)
         Assert.False(File.Exists(Path.Combine(Application.StartupPath, "rank", "rank0.xml")))
 
-        Play(2, 0, 2, 5, Sub() f.Close())
+        ' Closing the window during a drill ends the drill, then the program.
+        Dim hung As Boolean
+        Using go As New Timer With {.Interval = 20}, closer As New Timer With {.Interval = 300}, _
+              watchdog As New Timer With {.Interval = 10000}
+            AddHandler go.Tick, Sub()
+                                    go.Stop()
+                                    f.Button1.PerformClick()
+                                End Sub
+            AddHandler closer.Tick, Sub()
+                                        closer.Stop()
+                                        f.Close()
+                                    End Sub
+            AddHandler watchdog.Tick, Sub()
+                                          hung = True
+                                          Application.ExitThread()
+                                      End Sub
+            go.Start()
+            closer.Start()
+            watchdog.Start()
+            Global.lorrolin.My.MyProject.Application.Run(New String() {})
+        End Using
+        Assert.False(hung)
         Assert.True(f.IsDisposed)
     End Sub
 
