@@ -48,6 +48,7 @@ Partial Class Fm_Main
         'ComboBox1
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.ItemHeight = 20
         Me.ComboBox1.Items.AddRange(New Object() {"通常", "フラッシュ", "積み上げ", "進数", "分数"})
         Me.ComboBox1.Location = New System.Drawing.Point(12, 12)
         Me.ComboBox1.Name = "ComboBox1"
@@ -57,6 +58,7 @@ Partial Class Fm_Main
         'ComboBox2
         '
         Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox2.ItemHeight = 20
         Me.ComboBox2.Location = New System.Drawing.Point(130, 12)
         Me.ComboBox2.Name = "ComboBox2"
         Me.ComboBox2.Size = New System.Drawing.Size(150, 20)
@@ -66,7 +68,7 @@ Partial Class Fm_Main
         '
         Me.Label1.Location = New System.Drawing.Point(290, 15)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(40, 15)
+        Me.Label1.Size = New System.Drawing.Size(40, 20)
         Me.Label1.Text = "桁数"
         '
         'NumericUpDown1
@@ -83,7 +85,7 @@ Partial Class Fm_Main
         '
         Me.Label2.Location = New System.Drawing.Point(385, 15)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(50, 15)
+        Me.Label2.Size = New System.Drawing.Size(50, 20)
         Me.Label2.Text = "問題数"
         '
         'NumericUpDown2
@@ -99,7 +101,7 @@ Partial Class Fm_Main
         '
         Me.Label3.Location = New System.Drawing.Point(12, 45)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(50, 15)
+        Me.Label3.Size = New System.Drawing.Size(50, 20)
         Me.Label3.Text = "表示秒"
         '
         'NumericUpDown3
@@ -117,7 +119,7 @@ Partial Class Fm_Main
         '
         Me.Label4.Location = New System.Drawing.Point(130, 45)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(50, 15)
+        Me.Label4.Size = New System.Drawing.Size(50, 20)
         Me.Label4.Text = "空白秒"
         '
         'NumericUpDown4
@@ -135,7 +137,7 @@ Partial Class Fm_Main
         '
         Me.Label5.Location = New System.Drawing.Point(290, 45)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(40, 15)
+        Me.Label5.Size = New System.Drawing.Size(40, 20)
         Me.Label5.Text = "名前"
         '
         'TextBox2

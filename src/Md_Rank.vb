@@ -103,10 +103,10 @@ Module Md_Rank
                 Dim cls(cstMODE) As Cls_Rank
                 Dim xs As New System.Xml.Serialization _
                                     .XmlSerializer(GetType(Cls_Rank()))
-                Dim fst As New System.IO.FileStream(Fc_Path(i), _
+                Using fst As New System.IO.FileStream(Fc_Path(i), _
                                         System.IO.FileMode.Open)
-                cls = CType(xs.Deserialize(fst), Cls_Rank())
-                fst.Close()
+                    cls = CType(xs.Deserialize(fst), Cls_Rank())
+                End Using
             Catch
             End Try
         Next i

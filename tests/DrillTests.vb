@@ -95,6 +95,19 @@ Public Class DrillTests
         Assert.Equal({"1つみ目", "2つみ目", "3つみ目", "4つみ目", "5つみ目", "6つみ目"}, counts)
         Assert.Equal("× " & total & "  1位", f.LabelStat.Text)
         Assert.StartsWith("正解 5/6", f.LabelQues.Text)
+
+        ' With the total held at 0, no step may take it below 0: each one adds what it shows.
+        Dim shown As New List(Of String), kept As New List(Of String)
+        Play(2, 1, 1, 1, Sub()
+                             If f.TextBox1.Text <> "" Then Return
+                             shown.Add(f.LabelQues.Text)
+                             kept.Add(mmQuest)
+                             mmQuest = "0"
+                             Answer(If(shown.Count < 40, "0", "1"))
+                         End Sub)
+        For i As Int32 = 1 To 39
+            Assert.Equal(" + " & kept(i) & " =", shown(i))
+        Next
     End Sub
 
     <Fact>
