@@ -75,9 +75,8 @@ Module Md_Calc
     ''' Shows the question, then hands control to the form until it returns.
     ''' </summary>
     Private Sub Sr_InpExe(ByVal QuesStr As String)
-        Dim fm As Fm_Main = Fm_Main
-        fm.LabelQues.Text = QuesStr
-        fm.Sr_InpWaiter()
+        Fm_Main.LabelQues.Text = QuesStr
+        Fm_Main.Sr_InpWaiter()
     End Sub
 
     Public Sub Sr_Mode_Flash(ByVal mmFTime As Double, _
@@ -107,7 +106,7 @@ Module Md_Calc
                     ' DoEvents keeps the form responsive while this loop waits.
                     Do
                         Application.DoEvents()
-                    Loop While mmTime(j) >= CInt(sw.ElapsedMilliseconds.ToString("N"))
+                    Loop While mmTime(j) >= sw.ElapsedMilliseconds
                     ' Reset stops and zeroes the watch, so the next phase starts from 0.
                     sw.Reset()
                 Next j
@@ -242,11 +241,9 @@ Module Md_Calc
     End Function
 
     Private Function Fc_DecimalCreate() As Int32
-        Dim mmRandom As Int32
         Randomize()
         ' Rounds to a value from 1 to 255; 0 is never drawn.
-        mmRandom = 254 * Rnd() + 1
-        Return mmRandom
+        Return 254 * Rnd() + 1
     End Function
 
     Private Function Fc_DecToBin(ByVal mmDec As Int32) As String
@@ -279,7 +276,7 @@ Module Md_Calc
         For i As Int32 = 0 To 1
             Randomize()
             ' Rounds to 0..15, so 0 and F come up about half as often as the other digits.
-            mmRan = 15 * Rnd() + 0
+            mmRan = 15 * Rnd()
             mm &= mmHex(mmRan)
         Next i
         Return mm

@@ -100,7 +100,7 @@ Module Md_Rank
         For i = 0 To cstMODE
             ' A missing or unreadable file, as on the first run, is skipped by the empty Catch.
             Try
-                Dim cls(cstMODE) As Cls_Rank
+                Dim cls As Cls_Rank()
                 Dim xs As New System.Xml.Serialization _
                                     .XmlSerializer(GetType(Cls_Rank()))
                 Using fst As New System.IO.FileStream(Fc_Path(i), _
@@ -124,10 +124,8 @@ Module Md_Rank
     Public Sub Sr_RankShow(ByVal mmMode As Int32)
         Dim mmTxt As String = ""
         Dim mmUnit As String
-        Dim mmoD As Int32
         Dim i As Int32
 
-        mmoD = mmMode
         ' Mode 2 counts in つみ, like the running-total drill.
         If mmMode = 2 Then
             mmUnit = "つみ"
@@ -136,14 +134,14 @@ Module Md_Rank
 
         For i = 0 To cstMAX
             ' Empty places (score 0) are left out.
-            If pubScore(i, mmoD) > 0 Then
+            If pubScore(i, mmMode) > 0 Then
                 mmTxt &= " " & i + 1 & "位  " & _
-                                pubRank(i, mmoD) & "  " & _
-                                pubScore(i, mmoD) & "p  " & _
-                                pubKeta(i, mmoD) & "桁 " & _
-                                pubSiki(i, mmoD) & " " & _
-                                pubMonSuu(i, mmoD) & mmUnit & " " & _
-                                pubAvrT(i, mmoD) & vbCrLf
+                                pubRank(i, mmMode) & "  " & _
+                                pubScore(i, mmMode) & "p  " & _
+                                pubKeta(i, mmMode) & "桁 " & _
+                                pubSiki(i, mmMode) & " " & _
+                                pubMonSuu(i, mmMode) & mmUnit & " " & _
+                                pubAvrT(i, mmMode) & vbCrLf
             End If
         Next i
 
