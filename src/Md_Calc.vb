@@ -123,7 +123,7 @@ Module Md_Calc
 
     End Sub
 
-    Public Sub Sr_Mode_TumiAge(ByRef x As Int32, _
+    Public Sub Sr_Mode_TumiAge(ByRef mmRight As Int32, _
                                     ByVal mmSiki As Int32)
         Dim s As String = ""
 
@@ -159,7 +159,7 @@ Module Md_Calc
                 ' mmQuest carries the running total as text and is converted back to add each
                 ' step.
                 mmQuest = CInt(mmQuest) + mmRandom1
-                .LabelNum.Text = x + 1 & "つみ目"
+                .LabelNum.Text = mmRight + 1 & "つみ目"
                 ' The label shows the size of the step; its sign is in s.
                 If (mmRandom1 < 0) Then mmRandom1 *= -1
                 .LabelQues.Text = s & mmRandom1 & " ="
@@ -169,8 +169,8 @@ Module Md_Calc
 
     Public Sub Sr_Mode_xSinsuu(ByVal SikiNum As Int32)
 
-        Dim mm As String = ""
-        Dim mm2 As String = ""
+        Dim mmNum As String = ""
+        Dim mmAns As String = ""
         Dim i As Int32
 
         For i = 1 To mmAllQuest
@@ -178,49 +178,49 @@ Module Md_Calc
             ' Decimal values have no padding.
             Select Case SikiNum
                 Case 0  '2進数→10進数
-                    mm = Fc_BinaryCreate()
-                    mm2 = Fc_BinToDec(mm)
+                    mmNum = Fc_BinaryCreate()
+                    mmAns = Fc_BinToDec(mmNum)
                 Case 1  '2進数→16進数
-                    mm = Fc_BinaryCreate()
-                    mm2 = Fc_DecToHex(Fc_BinToDec(mm))
+                    mmNum = Fc_BinaryCreate()
+                    mmAns = Fc_DecToHex(Fc_BinToDec(mmNum))
                 Case 2  '10進数→2進数
-                    mm = Fc_DecimalCreate()
-                    mm2 = Fc_DecToBin(mm)
+                    mmNum = Fc_DecimalCreate()
+                    mmAns = Fc_DecToBin(mmNum)
                 Case 3  '10進数→16進数
-                    mm = Fc_DecimalCreate()
-                    mm2 = Fc_DecToHex(mm)
+                    mmNum = Fc_DecimalCreate()
+                    mmAns = Fc_DecToHex(mmNum)
                 Case 4  '16進数→2進数
-                    mm = Fc_HexaCreate()
-                    mm2 = Fc_DecToBin(Fc_HexToDec(mm))
+                    mmNum = Fc_HexaCreate()
+                    mmAns = Fc_DecToBin(Fc_HexToDec(mmNum))
                 Case 5  '16進数→10進数
-                    mm = Fc_HexaCreate()
-                    mm2 = Fc_HexToDec(mm)
+                    mmNum = Fc_HexaCreate()
+                    mmAns = Fc_HexToDec(mmNum)
             End Select
-            Sr_xSinsuu_2nd(mm, mm2)
+            Sr_xSinsuu_2nd(mmNum, mmAns)
             If (mmStoped) Then Return
         Next i
     End Sub
 
-    Private Sub Sr_xSinsuu_2nd(ByVal mm1 As String, _
-                                ByVal mm2 As String)
+    Private Sub Sr_xSinsuu_2nd(ByVal mmNum As String, _
+                                ByVal mmAns As String)
 
         With Fm_Main
-            .LabelQues.Text = mm1 & "="
-            mmQuest = mm2
+            .LabelQues.Text = mmNum & "="
+            mmQuest = mmAns
             .Sr_InpWaiter()
         End With
     End Sub
 
     Private Function Fc_BinaryCreate() As String
-        Dim mm(7) As Int32
+        Dim mmBit(7) As Int32
         Dim mmBino As String = ""
         Dim i As Int32
 
         ' Eight digits, each 0 or 1 with about equal chance; leading zeros are kept.
         For i = 0 To 7
             Randomize()
-            mm(i) = Fc_RandomCreate(1, 0, 0)
-            mmBino &= mm(i)
+            mmBit(i) = Fc_RandomCreate(1, 0, 0)
+            mmBino &= mmBit(i)
         Next i
         Return mmBino
     End Function
@@ -230,14 +230,14 @@ Module Md_Calc
     ''' digit adds 1: "10000011" gives 128 + 2 + 1 = 131.
     ''' </summary>
     Private Function Fc_BinToDec(ByVal mmBinary As String) As Int32
-        Dim mm As Int32
+        Dim mmDec As Int32
         Dim mmEx As Int32 = 2
 
         Do While (mmEx <= 8)
-            If CInt(Mid(mmBinary, 9 - mmEx, 1)) = 1 Then mm += 2 ^ (mmEx - 1)
+            If CInt(Mid(mmBinary, 9 - mmEx, 1)) = 1 Then mmDec += 2 ^ (mmEx - 1)
             mmEx += 1
         Loop
-        Return mm + CInt(Right(mmBinary, 1))
+        Return mmDec + CInt(Right(mmBinary, 1))
     End Function
 
     Private Function Fc_DecimalCreate() As Int32
@@ -260,7 +260,7 @@ Module Md_Calc
 
     Private Function Fc_HexaCreate() As String
         Dim mmHex(15) As String
-        Dim mm As String = ""
+        Dim mmHexa As String = ""
         Dim mmRan As Int32
 
         For i As Int32 = 0 To 9
@@ -277,9 +277,9 @@ Module Md_Calc
             Randomize()
             ' Rounds to 0..15, so 0 and F come up about half as often as the other digits.
             mmRan = 15 * Rnd()
-            mm &= mmHex(mmRan)
+            mmHexa &= mmHex(mmRan)
         Next i
-        Return mm
+        Return mmHexa
     End Function
 
     Private Function Fc_DecToHex(ByVal mmDec As Int32) As String
